@@ -43,8 +43,8 @@ Public Class Form1
                     [Continue] = False
                 End If
             Next Counter
-            For i As Integer = (NowX + 2) \ 3 * 3 - 2 To (NowX + 2) \ 3 * 3
-                For Counter = (NowY + 2) \ 3 * 3 - 2 To (NowY + 2) \ 3 * 3
+            For i As Integer = ((NowX + 2) \ 3) * 3 - 2 To ((NowX + 2) \ 3) * 3
+                For Counter = ((NowY + 2) \ 3) * 3 - 2 To ((NowY + 2) \ 3) * 3
                     If ((Labels(i, Counter).Text = e.KeyChar) And ((i <> NowX) Or (Counter <> NowY))) Then
                         [Continue] = False
                     End If
@@ -90,8 +90,8 @@ Public Class Form1
                 Labels(x, y).Height = 25
                 ' Cells are 25 px wide but spaced 24 px apart, so their borders overlap. Every
                 ' three cells add 2 px, which draws the box lines: x = 4 gives 5 + 96 + 2 = 103.
-                Labels(x, y).Left = 5 + x * 24 + (x - 1) \ 3 * 2
-                Labels(x, y).Top = 20 + y * 24 + (y - 1) \ 3 * 2
+                Labels(x, y).Left = 5 + x * 24 + ((x - 1) \ 3) * 2
+                Labels(x, y).Top = 20 + y * 24 + ((y - 1) \ 3) * 2
                 Labels(x, y).BorderStyle = BorderStyle.FixedSingle
                 Labels(x, y).Text = ""
                 Controls.Add(Labels(x, y))
@@ -177,9 +177,9 @@ Public Class Form1
                 Number(x, y).Possible(Number(i, y).Value) = False
             End If
         Next
-        ' Box bounds: for n = 5, (5 + 2) \ 3 * 3 = 6, so the range is 4 to 6.
-        For a As Integer = (x + 2) \ 3 * 3 - 2 To (x + 2) \ 3 * 3
-            For b As Integer = (y + 2) \ 3 * 3 - 2 To (y + 2) \ 3 * 3
+        ' Box bounds: for n = 5, ((5 + 2) \ 3) * 3 = 6, so the range is 4 to 6.
+        For a As Integer = ((x + 2) \ 3) * 3 - 2 To ((x + 2) \ 3) * 3
+            For b As Integer = ((y + 2) \ 3) * 3 - 2 To ((y + 2) \ 3) * 3
                 If Number(a, b).Value And ((a <> x) Or (b <> y)) Then
                     Number(x, y).Possible(Number(a, b).Value) = False
                 End If
@@ -246,8 +246,8 @@ Public Class Form1
                     Count(x, m)
                     Count(m, y)
                 Next m
-                For a As Integer = (x + 2) \ 3 * 3 - 2 To (x + 2) \ 3 * 3
-                    For b As Integer = (y + 2) \ 3 * 3 - 2 To (y + 2) \ 3 * 3
+                For a As Integer = ((x + 2) \ 3) * 3 - 2 To ((x + 2) \ 3) * 3
+                    For b As Integer = ((y + 2) \ 3) * 3 - 2 To ((y + 2) \ 3) * 3
                         If (a <> x) Or (b <> y) Then
                             Count(a, b)
                         End If
@@ -268,8 +268,8 @@ Public Class Form1
             Count(x, i)
             Count(i, y)
         Next
-        For a As Integer = (x + 2) \ 3 * 3 - 2 To (x + 2) \ 3 * 3
-            For b As Integer = (y + 2) \ 3 * 3 - 2 To (y + 2) \ 3 * 3
+        For a As Integer = ((x + 2) \ 3) * 3 - 2 To ((x + 2) \ 3) * 3
+            For b As Integer = ((y + 2) \ 3) * 3 - 2 To ((y + 2) \ 3) * 3
                 If (a <> x) Or (b <> y) Then
                     Count(a, b)
                 End If

@@ -1,7 +1,11 @@
+Imports System.Drawing
 Imports Sudoku
 
 Public Class JobTests
     Implements IDisposable
+
+    ' The solver needs guesses here, and backs out of wrong ones 23 times.
+    Const Hard As String = "800703000003682000005490080004007096000800000007069000021000308008500007090008002"
 
     Private ReadOnly form As Form1 = Shown()
 
@@ -9,8 +13,12 @@ Public Class JobTests
         form.Dispose()
     End Sub
 
+    Private Function Solve() As String
+        Return Answer("OK", Sub() Item(form, "Operation", "Calculate answer").PerformClick())
+    End Function
+
     <Fact>
-    Public Sub StartShowsIconMenusAndEmptyGrid()
+    Public Sub StartShowsIconMenusAndEmptyGridWithBoxGaps()
         Assert.Equal("Sudoku solver 2.0", form.Text)
         Assert.NotNull(form.Icon)
         Assert.Equal({"Command", "Operation", "About"}, form.MainMenuStrip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
@@ -20,5 +28,79 @@ Public Class JobTests
                 Assert.Same(form, form.Labels(x, y).Parent)
             Next
         Next
+        For n As Integer = 2 To 9
+            Dim gap As Integer = If(n Mod 3 = 1, 26, 24)
+            Assert.Equal(gap, form.Labels(n, 1).Left - form.Labels(n - 1, 1).Left)
+            Assert.Equal(gap, form.Labels(1, n).Top - form.Labels(1, n - 1).Top)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub EnterDigitLandsUnlessRowColumnOrBoxHoldsIt()
+        Click(form.Labels(2, 2))
+        Press(form, "5"c)
+        Assert.Equal("5", form.Labels(2, 2).Text)
+        Assert.Equal(Color.Transparent, form.Labels(2, 2).BackColor)
+        For Each cell In {form.Labels(9, 2), form.Labels(2, 9), form.Labels(3, 3)}
+            Click(cell)
+            Press(form, "5"c)
+            Assert.Equal("", cell.Text)
+            Assert.Equal(Color.Blue, cell.BackColor)
+        Next
+        Click(form.Labels(2, 2))
+        Press(form, "5"c)
+        Assert.Equal("5", form.Labels(2, 2).Text)
+        Assert.Equal(Color.Blue, form.Labels(2, 2).BackColor)
+        Press(form, ChrW(8))
+        Assert.Equal("", form.Labels(2, 2).Text)
+        Assert.Equal(Color.Transparent, form.Labels(2, 2).BackColor)
+    End Sub
+
+    <Fact>
+    Public Sub CalculateAnswerSolvesAndColoursSolverDigits()
+        Enter(form, Hard)
+        Assert.Null(Solve())
+        Dim digits = Enumerable.Range(1, 9).Select(Function(d) d.ToString())
+        For m As Integer = 1 To 9
+            Dim n = m
+            Dim row = Enumerable.Range(1, 9).Select(Function(x) form.Labels(x, n).Text)
+            Dim column = Enumerable.Range(1, 9).Select(Function(y) form.Labels(n, y).Text)
+            Dim box = Enumerable.Range(0, 9).Select(Function(i) form.Labels(((n - 1) Mod 3) * 3 + i Mod 3 + 1, ((n - 1) \ 3) * 3 + i \ 3 + 1).Text)
+            Assert.Equal(digits, row.OrderBy(Function(d) d))
+            Assert.Equal(digits, column.OrderBy(Function(d) d))
+            Assert.Equal(digits, box.OrderBy(Function(d) d))
+        Next
+        For i As Integer = 0 To 80
+            Dim cell = form.Labels(i Mod 9 + 1, i \ 9 + 1)
+            If Hard(i) <> "0"c Then Assert.Equal(Hard(i).ToString(), cell.Text)
+            Assert.Equal(If(Hard(i) = "0"c, Color.Green, Color.Transparent), cell.BackColor)
+        Next
+        Assert.True(Item(form, "Operation", "Step by step").Available)
+    End Sub
+
+    <Fact>
+    Public Sub CalculateAnswerWithoutSolutionSaysSo()
+        Enter(form, "12345678.........9" & New String("."c, 63))
+        Assert.Equal("Error", Solve())
+    End Sub
+
+    <Fact>
+    Public Sub StepByStepShowsSolverDigitsInOrderThenSaysAllShown()
+        Enter(form, Hard)
+        Solve()
+        Dim stepItem = Item(form, "Operation", "Step by step")
+        stepItem.PerformClick()
+        Dim first = form.Labels(form.Stack(1).x, form.Stack(1).y)
+        Dim shown = Enumerable.Range(0, 81).Count(Function(i) form.Labels(i Mod 9 + 1, i \ 9 + 1).Text <> "")
+        Assert.Equal(Hard.Count(Function(c) c <> "0"c) + 1, shown)
+        Assert.Equal(Color.Red, first.BackColor)
+        Assert.NotEqual("", first.Text)
+        stepItem.PerformClick()
+        Assert.Equal(Color.Transparent, first.BackColor)
+        Assert.Equal(Color.Red, form.Labels(form.Stack(2).x, form.Stack(2).y).BackColor)
+        For n As Integer = 3 To form.Unknown
+            stepItem.PerformClick()
+        Next
+        Assert.Equal("notification", Answer("OK", Sub() stepItem.PerformClick()))
     End Sub
 End Class

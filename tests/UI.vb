@@ -20,6 +20,16 @@ Public Module UI
         Raise(form, "OnKeyPress", New KeyPressEventArgs(key))
     End Sub
 
+    ' Types puzzle, 81 digits row by row with 0 or . for an empty cell, into its cells.
+    Public Sub Enter(form As Sudoku.Form1, puzzle As String)
+        For i As Integer = 0 To 80
+            If puzzle(i) <> "0"c AndAlso puzzle(i) <> "."c Then
+                Click(form.Labels(i Mod 9 + 1, i \ 9 + 1))
+                Press(form, puzzle(i))
+            End If
+        Next
+    End Sub
+
     Public Function Item(form As Form, menu As String, text As String) As ToolStripMenuItem
         Dim top As ToolStripMenuItem = form.MainMenuStrip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = menu)
         Return If(text Is Nothing, top, top.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = text))
