@@ -103,4 +103,54 @@ Public Class JobTests
         Next
         Assert.Equal("notification", Answer("OK", Sub() stepItem.PerformClick()))
     End Sub
+
+    <Fact>
+    Public Sub ClickSelectsCellAndMovesSelection()
+        Click(form.Labels(1, 1))
+        Assert.Equal(Color.Blue, form.Labels(1, 1).BackColor)
+        Click(form.Labels(5, 7))
+        Assert.Equal(Color.Blue, form.Labels(5, 7).BackColor)
+        Assert.Equal(Color.Transparent, form.Labels(1, 1).BackColor)
+    End Sub
+
+    <Fact>
+    Public Sub ClearAnswersKeepsGivenDigits()
+        Enter(form, Hard)
+        Solve()
+        Item(form, "Command", "Clear answers").PerformClick()
+        For i As Integer = 0 To 80
+            Dim cell = form.Labels(i Mod 9 + 1, i \ 9 + 1)
+            Assert.Equal(If(Hard(i) = "0"c, "", Hard(i).ToString()), cell.Text)
+            Assert.Equal(Color.Transparent, cell.BackColor)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ClearSudokuEmptiesGridAndHidesStepByStep()
+        Enter(form, Hard)
+        Solve()
+        Item(form, "Command", "Clear Sudoku").PerformClick()
+        For Each cell As Label In form.Labels
+            If cell IsNot Nothing Then Assert.Equal("", cell.Text)
+        Next
+        Assert.False(Item(form, "Operation", "Step by step").Available)
+    End Sub
+
+    <Fact>
+    Public Sub ExitAskedAndAnsweredNoGoesOn()
+        Assert.Equal("Exit", Answer("No", Sub() Item(form, "Command", "Exit").PerformClick()))
+        Assert.True(form.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingAskedAndAnsweredNoKeepsWindow()
+        Assert.Equal("Exit", Answer("No", Sub() form.Close()))
+        Assert.True(form.Visible)
+        Assert.False(form.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsBox()
+        Assert.Equal("About", Answer("OK", Sub() Item(form, "About", Nothing).PerformClick()))
+    End Sub
 End Class
