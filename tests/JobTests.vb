@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports Sudoku
-
 Public Class JobTests
     Implements IDisposable
 

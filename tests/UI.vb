@@ -2,8 +2,8 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Module UI
-    Public Function Shown() As Sudoku.Form1
-        Dim form As New Sudoku.Form1
+    Public Function Shown() As Form1
+        Dim form As New Form1
         form.Show()
         Return form
     End Function
@@ -21,7 +21,7 @@ Public Module UI
     End Sub
 
     ' Types puzzle, 81 digits row by row with 0 or . for an empty cell, into its cells.
-    Public Sub Enter(form As Sudoku.Form1, puzzle As String)
+    Public Sub Enter(form As Form1, puzzle As String)
         For i As Integer = 0 To 80
             If puzzle(i) <> "0"c AndAlso puzzle(i) <> "."c Then
                 Click(form.Labels(i Mod 9 + 1, i \ 9 + 1))
@@ -43,7 +43,7 @@ Public Module UI
         AddHandler timer.Tick,
             Sub()
                 For Each box As Form In Application.OpenForms
-                    If TypeOf box IsNot Sudoku.Form1 Then
+                    If TypeOf box IsNot Form1 Then
                         timer.Stop()
                         caption = box.Text
                         Dim button = box.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = reply)
