@@ -38,11 +38,11 @@ Public Class JobTests
         Press(form, "5"c)
         Assert.Equal("5", form.Labels(2, 2).Text)
         Assert.Equal(Color.Transparent, form.Labels(2, 2).BackColor)
-        For Each cell In {form.Labels(9, 2), form.Labels(2, 9), form.Labels(3, 3)}
-            Click(cell)
+        For Each square In {form.Labels(9, 2), form.Labels(2, 9), form.Labels(3, 3)}
+            Click(square)
             Press(form, "5"c)
-            Assert.Equal("", cell.Text)
-            Assert.Equal(Color.Blue, cell.BackColor)
+            Assert.Equal("", square.Text)
+            Assert.Equal(Color.Blue, square.BackColor)
         Next
         Click(form.Labels(2, 2))
         Press(form, "5"c)
@@ -68,9 +68,9 @@ Public Class JobTests
             Assert.Equal(digits, box.OrderBy(Function(d) d))
         Next
         For i As Integer = 0 To 80
-            Dim cell = form.Labels(i Mod 9 + 1, i \ 9 + 1)
-            If Hard(i) <> "0"c Then Assert.Equal(Hard(i).ToString(), cell.Text)
-            Assert.Equal(If(Hard(i) = "0"c, Color.Green, Color.Transparent), cell.BackColor)
+            Dim square = Cell(form, i)
+            If Hard(i) <> "0"c Then Assert.Equal(Hard(i).ToString(), square.Text)
+            Assert.Equal(If(Hard(i) = "0"c, Color.Green, Color.Transparent), square.BackColor)
         Next
         Assert.True(Item(form, "Operation", "Step by step").Available)
     End Sub
@@ -88,7 +88,7 @@ Public Class JobTests
         Dim stepItem = Item(form, "Operation", "Step by step")
         stepItem.PerformClick()
         Dim first = form.Labels(form.Stack(1).x, form.Stack(1).y)
-        Dim shown = Enumerable.Range(0, 81).Count(Function(i) form.Labels(i Mod 9 + 1, i \ 9 + 1).Text <> "")
+        Dim shown = Enumerable.Range(0, 81).Count(Function(i) Cell(form, i).Text <> "")
         Assert.Equal(Hard.Count(Function(c) c <> "0"c) + 1, shown)
         Assert.Equal(Color.Red, first.BackColor)
         Assert.NotEqual("", first.Text)
@@ -116,9 +116,9 @@ Public Class JobTests
         Solve()
         Item(form, "Command", "Clear answers").PerformClick()
         For i As Integer = 0 To 80
-            Dim cell = form.Labels(i Mod 9 + 1, i \ 9 + 1)
-            Assert.Equal(If(Hard(i) = "0"c, "", Hard(i).ToString()), cell.Text)
-            Assert.Equal(Color.Transparent, cell.BackColor)
+            Dim square = Cell(form, i)
+            Assert.Equal(If(Hard(i) = "0"c, "", Hard(i).ToString()), square.Text)
+            Assert.Equal(Color.Transparent, square.BackColor)
         Next
     End Sub
 
@@ -127,8 +127,8 @@ Public Class JobTests
         Enter(form, Hard)
         Solve()
         Item(form, "Command", "Clear Sudoku").PerformClick()
-        For Each cell As Label In form.Labels
-            If cell IsNot Nothing Then Assert.Equal("", cell.Text)
+        For i As Integer = 0 To 80
+            Assert.Equal("", Cell(form, i).Text)
         Next
         Assert.False(Item(form, "Operation", "Step by step").Available)
     End Sub

@@ -20,11 +20,16 @@ Public Module UI
         Raise(form, "OnKeyPress", New KeyPressEventArgs(key))
     End Sub
 
+    ' The i-th cell, counting row by row from 0.
+    Public Function Cell(form As Form1, i As Integer) As Label
+        Return form.Labels(i Mod 9 + 1, i \ 9 + 1)
+    End Function
+
     ' Types puzzle, 81 digits row by row with 0 or . for an empty cell, into its cells.
     Public Sub Enter(form As Form1, puzzle As String)
         For i As Integer = 0 To 80
             If puzzle(i) <> "0"c AndAlso puzzle(i) <> "."c Then
-                Click(form.Labels(i Mod 9 + 1, i \ 9 + 1))
+                Click(Cell(form, i))
                 Press(form, puzzle(i))
             End If
         Next
