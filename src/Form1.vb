@@ -259,11 +259,12 @@ Public Class Form1
                 End If
             End If
         Next i
-        ' No candidate led to a solution, so pop this cell and reset it to 0. Its row, column and
-        ' box are recounted so their candidate lists match the grid again before the caller tries
-        ' its next value.
+        ' No candidate led to a solution, so pop this cell, reset it to 0 and blank its label. Its
+        ' row, column and box are recounted so their candidate lists match the grid again before
+        ' the caller tries its next value.
         Pointer -= 1
         Number(x, y).Value = 0
+        Labels(x, y).Text = ""
         For i = 1 To 9
             Count(x, i)
             Count(i, y)

@@ -76,9 +76,14 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub CalculateAnswerWithoutSolutionSaysSo()
-        Enter(form, "12345678.........9" & New String("."c, 63))
+    Public Sub CalculateAnswerWithoutSolutionSaysSoAndLeavesNoGuesses()
+        ' Both empty cells of the first row can only take 9, so the search guesses one, then fails.
+        Dim puzzle As String = "1234567.." & "........8" & New String("."c, 63)
+        Enter(form, puzzle)
         Assert.Equal("Error", Solve())
+        For i As Integer = 0 To 80
+            Assert.Equal(If(puzzle(i) = "."c, "", puzzle(i).ToString()), Cell(form, i).Text)
+        Next
     End Sub
 
     <Fact>
