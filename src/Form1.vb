@@ -288,7 +288,16 @@ Public Class Form1
                 End If
             Next
         Next
+        ' Execute calls DoEvents, so the items that reset the grid or the search stay off meanwhile.
+        显示答案ToolStripMenuItem.Enabled = False
+        提示下一步ToolStripMenuItem.Enabled = False
+        ToolStripMenuItem1.Enabled = False
+        ToolStripMenuItem3.Enabled = False
         Execute()
+        显示答案ToolStripMenuItem.Enabled = True
+        提示下一步ToolStripMenuItem.Enabled = True
+        ToolStripMenuItem1.Enabled = True
+        ToolStripMenuItem3.Enabled = True
         If Success = False Then
             MsgBox("Sorry, this sudoku has no solution. Please check and try again", MsgBoxStyle.Exclamation, "Error")
         Else

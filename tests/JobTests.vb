@@ -56,6 +56,13 @@ Public Class JobTests
     <Fact>
     Public Sub CalculateAnswerSolvesAndColoursSolverDigits()
         Enter(form, Hard)
+        ' A click on Clear answers while the search runs must not reset it.
+        Dim meanwhile As New Timer With {.Interval = 1}
+        AddHandler meanwhile.Tick, Sub()
+                                       meanwhile.Stop()
+                                       Item(form, "Command", "Clear answers").PerformClick()
+                                   End Sub
+        meanwhile.Start()
         Assert.Null(Solve())
         Dim digits = Enumerable.Range(1, 9).Select(Function(d) d.ToString())
         For m As Integer = 1 To 9
