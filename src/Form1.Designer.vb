@@ -24,9 +24,9 @@ Partial Class Form1
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
         Me.游戏ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ClearAnswersToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ClearSudokuToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.退出ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.提示ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.显示答案ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -38,27 +38,27 @@ Partial Class Form1
         '
         '游戏ToolStripMenuItem
         '
-        Me.游戏ToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem3, Me.ToolStripMenuItem1, Me.ToolStripMenuItem2, Me.退出ToolStripMenuItem})
+        Me.游戏ToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClearAnswersToolStripMenuItem, Me.ClearSudokuToolStripMenuItem, Me.ToolStripSeparator1, Me.退出ToolStripMenuItem})
         Me.游戏ToolStripMenuItem.Name = "游戏ToolStripMenuItem"
         Me.游戏ToolStripMenuItem.Size = New System.Drawing.Size(76, 20)
         Me.游戏ToolStripMenuItem.Text = "Command"
         '
-        'ToolStripMenuItem3
+        'ClearAnswersToolStripMenuItem
         '
-        Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
-        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(152, 22)
-        Me.ToolStripMenuItem3.Text = "Clear answers"
+        Me.ClearAnswersToolStripMenuItem.Name = "ClearAnswersToolStripMenuItem"
+        Me.ClearAnswersToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
+        Me.ClearAnswersToolStripMenuItem.Text = "Clear answers"
         '
-        'ToolStripMenuItem1
+        'ClearSudokuToolStripMenuItem
         '
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(152, 22)
-        Me.ToolStripMenuItem1.Text = "Clear Sudoku"
+        Me.ClearSudokuToolStripMenuItem.Name = "ClearSudokuToolStripMenuItem"
+        Me.ClearSudokuToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
+        Me.ClearSudokuToolStripMenuItem.Text = "Clear Sudoku"
         '
-        'ToolStripMenuItem2
+        'ToolStripSeparator1
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(149, 6)
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
+        Me.ToolStripSeparator1.Size = New System.Drawing.Size(149, 6)
         '
         '退出ToolStripMenuItem
         '
@@ -123,14 +123,14 @@ Partial Class Form1
 
     End Sub
     Friend WithEvents 游戏ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents 退出ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 提示ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 提示下一步ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 显示答案ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearSudokuToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 关于ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearAnswersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 
 End Class

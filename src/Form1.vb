@@ -115,7 +115,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+    Private Sub ClearSudokuToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearSudokuToolStripMenuItem.Click
         提示下一步ToolStripMenuItem.Visible = False
         For x As Integer = 1 To 9
             For y As Integer = 1 To 9
@@ -291,13 +291,13 @@ Public Class Form1
         ' Execute calls DoEvents, so the items that reset the grid or the search stay off meanwhile.
         显示答案ToolStripMenuItem.Enabled = False
         提示下一步ToolStripMenuItem.Enabled = False
-        ToolStripMenuItem1.Enabled = False
-        ToolStripMenuItem3.Enabled = False
+        ClearSudokuToolStripMenuItem.Enabled = False
+        ClearAnswersToolStripMenuItem.Enabled = False
         Execute()
         显示答案ToolStripMenuItem.Enabled = True
         提示下一步ToolStripMenuItem.Enabled = True
-        ToolStripMenuItem1.Enabled = True
-        ToolStripMenuItem3.Enabled = True
+        ClearSudokuToolStripMenuItem.Enabled = True
+        ClearAnswersToolStripMenuItem.Enabled = True
         If Success = False Then
             MsgBox("Sorry, this sudoku has no solution. Please check and try again", MsgBoxStyle.Exclamation, "Error")
         Else
@@ -344,7 +344,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
+    Private Sub ClearAnswersToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearAnswersToolStripMenuItem.Click
         Success = False
         Pointer = 0
         For x As Integer = 1 To 9
