@@ -25,7 +25,7 @@ Public Class Form1
     Public Now As Short
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'Have a confirmation when closing the form.
-        e.Cancel = (MsgBox("Are you sure to exit？", CType((MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2), MsgBoxStyle), "Exit") = MsgBoxResult.No)
+        e.Cancel = (MsgBox("Are you sure to exit？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "Exit") = MsgBoxResult.No)
     End Sub
 
 
@@ -110,7 +110,7 @@ Public Class Form1
     End Sub
 
     Private Sub 退出ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 退出ToolStripMenuItem.Click
-        If MsgBox("Are you sure to exit？", CType((MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2), MsgBoxStyle), "Exit") = MsgBoxResult.Yes Then
+        If MsgBox("Are you sure to exit？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "Exit") = MsgBoxResult.Yes Then
             End
         End If
     End Sub
