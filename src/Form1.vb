@@ -65,7 +65,7 @@ Public Class Form1
                     Labels(NowX, NowY).BackColor = System.Drawing.Color.Blue
                 End If
             End If
-        ElseIf (e.KeyChar = Chr(8)) And (NowX * NowY <> 0) Then
+        ElseIf (e.KeyChar = vbBack) And (NowX * NowY <> 0) Then
             Labels(NowX, NowY).BackColor = System.Drawing.Color.Transparent
             Labels(NowX, NowY).Text = ""
             NowX = 0
